@@ -538,6 +538,7 @@ Friend Class frmMain
             argPathKey = System.IO.Path.GetExtension(argPath)
         End If
         If Not ImageList2.Images.ContainsKey(argPathKey) Then
+            ImageList2.Images.Add(argPathKey, GetShellopenIconAsImage(argPath))
             ImageList2.Images.Add(argPathKey & "-open", GetShellopenIconAsImage(argPath))
         End If
 
