@@ -731,7 +731,7 @@ Friend Class frmMain
                             If b = 0 Then
                                 Cmdstr = AssignString & Cmdstr            'load command to ASSIGN table
                                 Call Sout(Cmdstr)                         'send string to command table using Assign
-                                If ErrFlg Then
+                                If ErrFlag Then
                                     Console.Beep()
                                     MsgBox("Sout error.  Check Command Table for errors.", MsgBoxStyle.OkCancel, "Sout Error")
                                     VFlag = 1
@@ -762,7 +762,7 @@ Friend Class frmMain
                     End While
                 Next
                 ' Save is offered only when every command read back an ESR of 0.
-                If ErrFlg = 0 And ESRErr = 0 Then
+                If ErrFlag = 0 And ESRErr = 0 Then
                     txtResults.Text = "File successfully loaded, press the Save Configuration button now to save the new configuration" & NL & txtResults.Text
                     cmdSave.Enabled = True
                     cmdLoadTable.Enabled = False
