@@ -19,7 +19,7 @@ Public Class Device239x
     Private Declare Function symlink Lib "libc" (ByVal target As String, ByVal link As String) As Integer
     Private Const O_RDWR As Integer = 2, O_NOCTTY As Integer = &H100, FIONREAD As Integer = &H541B
 
-    Public ReadOnly Model As String
+    Private ReadOnly Model As String
     ''' <summary>The command table, "n, field, ..." under its number n.</summary>
     Public ReadOnly Table As New SortedDictionary(Of Integer, String)
     Private ReadOnly LinkPath As String
