@@ -1,5 +1,3 @@
-Imports M239xTableLoader
-
 ''' <summary>
 ''' One folder for the whole run, as the README's start lays it out: a "C:" link to itself and
 ''' the device stand-in (a 2399) on the port link COM3.
