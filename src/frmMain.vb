@@ -132,16 +132,17 @@ Friend Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Busy-waits on DateAndTime.Timer, seconds since midnight, so the form does not repaint or
-    ''' respond until it returns. Example: 0.2 spins for about 200 ms, 6.0 for six seconds.
+    ''' Busy-waits on the Stopwatch's timestamp in seconds, which does not wrap at midnight, so the
+    ''' form does not repaint or respond until it returns. Example: 0.2 spins for about 200 ms, 6.0
+    ''' for six seconds.
     ''' </summary>
     Public Sub Tdelay(ByRef delaytime As Double)
         'delay function
         Try
             Dim begintime, Tyme As Double
-            begintime = DateAndTime.Timer
+            begintime = Stopwatch.GetTimestamp / Stopwatch.Frequency
             Do
-                Tyme = DateAndTime.Timer
+                Tyme = Stopwatch.GetTimestamp / Stopwatch.Frequency
             Loop Until Tyme >= begintime + delaytime
 
         Catch tdelayerror As Exception
@@ -603,9 +604,9 @@ Friend Class frmMain
         cmdSave.Enabled = False
         ' TreeNode.ToString returns "TreeNode: " followed by the node text, so the file name
         ' starts two characters after the first colon. Example: "TreeNode: table.csv" gives pos 9
-        ' and Entry "table.csv". File nodes hold only the name, so the parser opens it relative to
-        ' the current directory.
-        Entry = TreeView1.SelectedNode.ToString
+        ' and Entry "table.csv". With no node selected Entry stays empty and fails the csv check.
+        ' The parser opens the full path that the node's Tag holds.
+        If TreeView1.SelectedNode IsNot Nothing Then Entry = TreeView1.SelectedNode.ToString
         pos = InStr(Entry, ":")                     'this pulls the file name out of the treeview node
         Entry = Mid$(Entry, pos + 2, Len(Entry) - pos)
         If InStr(Entry, "csv") = 0 Then          'forces load csv tables only
@@ -613,7 +614,7 @@ Friend Class frmMain
             cmdLoadTable.Enabled = False
             Exit Sub
         End If
-        Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(Entry)
+        Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(TreeView1.SelectedNode.Tag.ToString)
             With MyReader
                 .TextFieldType = FileIO.FieldType.Delimited
                 .SetDelimiters(",")
@@ -637,8 +638,12 @@ Friend Class frmMain
                             End If
                         End If
                         If mstr <> "" Then
-                            MsgBox("File Title is " & mstr & ".  Press OK to load file", MsgBoxStyle.OkCancel, "File Title")
+                            ans = MsgBox("File Title is " & mstr & ".  Press OK to load file", MsgBoxStyle.OkCancel, "File Title")
                             VFlag = 0
+                            If ans <> MsgBoxResult.Ok Then
+                                cmdLoadTable.Enabled = False
+                                Exit Sub
+                            End If
                         End If
                     Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
                         Exit While
@@ -666,12 +671,20 @@ Friend Class frmMain
                             commaf = commaf + 1
                         Next
                         If NumChars > 100 Then
-                            MsgBox("Number of commands " & Str(NumChars) & " seems high.  Load File?", MsgBoxStyle.YesNo, "Possible command count error")
+                            ans = MsgBox("Number of commands " & Str(NumChars) & " seems high.  Load File?", MsgBoxStyle.YesNo, "Possible command count error")
                             VFlag = False
+                            If ans <> MsgBoxResult.Yes Then
+                                cmdLoadTable.Enabled = False
+                                Exit Sub
+                            End If
                         End If
                         If DelayTmp > 4 Then
-                            MsgBox("Delay time " & Str(DelayTmp) & " seems high.  Load File?", MsgBoxStyle.YesNo, "Possible delaytime error")
+                            ans = MsgBox("Delay time " & Str(DelayTmp) & " seems high.  Load File?", MsgBoxStyle.YesNo, "Possible delaytime error")
                             VFlag = False
+                            If ans <> MsgBoxResult.Yes Then
+                                cmdLoadTable.Enabled = False
+                                Exit Sub
+                            End If
                         End If
                     Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
                         Exit While
@@ -758,10 +771,12 @@ Friend Class frmMain
                             a = a + 1
 
                         Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
+                            txtResults.Text = txtResults.Text & NL & ex.Message
+                            ESRErr = ESRErr + 1
                         End Try
                     End While
                 Next
-                ' Save is offered only when every command read back an ESR of 0.
+                ' Save is offered only when every command line could be read and read back an ESR of 0.
                 If ErrFlag = 0 And ESRErr = 0 Then
                     txtResults.Text = "File successfully loaded, press the Save Configuration button now to save the new configuration" & NL & txtResults.Text
                     cmdSave.Enabled = True

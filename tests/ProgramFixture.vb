@@ -35,9 +35,30 @@ Public MustInherit Class FormTest
         Form.Show()
     End Sub
 
+    ''' <summary>Expands the node afresh, so its children are read from disk, and returns their names.</summary>
     Protected Function Expand(ByVal node As TreeNode) As String()
+        node.Collapse()
         node.Expand()
         Return node.Nodes.Cast(Of TreeNode).Select(Function(child) child.Text).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Runs the step while answering the message boxes it shows, in order, with the given buttons
+    ''' (Cancel once they run out); returns the boxes' titles.
+    ''' </summary>
+    Protected Function Answering(ByVal stepTaken As Action, ByVal ParamArray answers As DialogResult()) As List(Of String)
+        Dim titles As New List(Of String)
+        Using ticker As New Timer With {.Interval = 50}
+            AddHandler ticker.Tick, Sub()
+                                        For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(open) open IsNot Form AndAlso open.Visible AndAlso open.DialogResult = DialogResult.None).ToArray()
+                                            box.DialogResult = If(titles.Count < answers.Length, answers(titles.Count), DialogResult.Cancel)
+                                            titles.Add(box.Text)
+                                        Next
+                                    End Sub
+            ticker.Start()
+            stepTaken()
+        End Using
+        Return titles
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
