@@ -570,10 +570,8 @@ Friend Class frmMain
         Dim Entry As String = ""
         Dim temp1 As String
         Dim i As Integer
-        Dim Numcmds As Integer
-        Dim strr As String = ""
         Dim pos As Integer
-        Dim NumChars As Integer = 4096
+        Dim Numcmds As Integer = 4096
         Dim a As Integer
         Dim b As Integer
         Dim ans As Integer
@@ -590,7 +588,7 @@ Friend Class frmMain
         Dim ESRstr As String = ""
         Dim ESRErr As Integer
         Dim nstr As String = ""         'nstr = numrecords
-        Dim mstr As String = ""
+        Dim title As String = ""
         Dim model As String = ""        'model from table read
         Dim tableCmd As String = ""     'table command from table
 
@@ -624,21 +622,21 @@ Friend Class frmMain
                     Try
                         Dim fields() As String = .ReadFields
                         For Each vfield In fields
-                            If commaf = 0 Then strr = vfield             'field indicator from comma delimited table
-                            If commaf = 1 Then mstr = vfield
+                            If commaf = 0 Then model = vfield            'field indicator from comma delimited table
+                            If commaf = 1 Then title = vfield
                             commaf = commaf + 1
                         Next
                         ' ThisModel comes from the *IDN? reply read by Set and is empty until that
                         ' succeeds, so without it every file prompts here.
-                        If strr <> ThisModel Then
-                            ans = MsgBox("Model number in file " & strr & " does not match Model " & ThisModel & " in IDN message.  Continue(Y) or quit(N).", MsgBoxStyle.YesNo, "Model number not exact match")
+                        If model <> ThisModel Then
+                            ans = MsgBox("Model number in file " & model & " does not match Model " & ThisModel & " in IDN message.  Continue(Y) or quit(N).", MsgBoxStyle.YesNo, "Model number not exact match")
                             If ans <> MsgBoxResult.Yes Then
                                 cmdLoadTable.Enabled = False
                                 Exit Sub
                             End If
                         End If
-                        If mstr <> "" Then
-                            ans = MsgBox("File Title is " & mstr & ".  Press OK to load file", MsgBoxStyle.OkCancel, "File Title")
+                        If title <> "" Then
+                            ans = MsgBox("File Title is " & title & ".  Press OK to load file", MsgBoxStyle.OkCancel, "File Title")
                             VFlag = 0
                             If ans <> MsgBoxResult.Ok Then
                                 cmdLoadTable.Enabled = False
@@ -664,14 +662,14 @@ Friend Class frmMain
                     Try
                         Dim fields() As String = .ReadFields
                         For Each vfield In fields
-                            If commaf = 0 Then NumChars = Val(vfield)             'field indicator from comma delimited table
+                            If commaf = 0 Then Numcmds = Val(vfield)              'field indicator from comma delimited table
                             If commaf = 1 Then nstr = vfield                       'number of total commands in list
                             If commaf = 2 Then DelayTmp = Val(vfield)             'delay in sec between commands, entered as 1.5 for 1.5 sec
                             If commaf = 3 Then nstr = vfield
                             commaf = commaf + 1
                         Next
-                        If NumChars > 100 Then
-                            ans = MsgBox("Number of commands " & Str(NumChars) & " seems high.  Load File?", MsgBoxStyle.YesNo, "Possible command count error")
+                        If Numcmds > 100 Then
+                            ans = MsgBox("Number of commands " & Str(Numcmds) & " seems high.  Load File?", MsgBoxStyle.YesNo, "Possible command count error")
                             VFlag = False
                             If ans <> MsgBoxResult.Yes Then
                                 cmdLoadTable.Enabled = False
@@ -708,7 +706,7 @@ Friend Class frmMain
                     AssignString = "ASSIGN:ANSI "
                 End If
 
-                For a = 1 To NumChars                              'loads and verifies command strings
+                For a = 1 To Numcmds                               'loads and verifies command strings
                     While (.EndOfData <> True)
                         Try                                     'MSG checks for format errors in test table, reads entries by comma delimiters
                             Cmdstr = ""
