@@ -282,7 +282,6 @@ Friend Class frmMain
         Dim pos As Integer
         Dim ln As Short
         Dim i As Integer
-        Dim delaytime As Double
         Dim pos1 As Short
         Dim tempresults As String
         Dim len1 As Short
@@ -291,8 +290,7 @@ Friend Class frmMain
         txtError.Visible = False
         RstTime = 0
         Try
-            delaytime = 0.2
-            Call Tdelay(delaytime)                     'at least 140 msec between command and response for LAN
+            Call Tdelay(0.2)                           'at least 140 msec between command and response for LAN
             tempresults = ""
             i = 0
             Do
@@ -568,8 +566,6 @@ Friend Class frmMain
 
     Private Sub cmdLoadTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoadTable.Click
         Dim Entry As String = ""
-        Dim temp1 As String
-        Dim i As Integer
         Dim pos As Integer
         Dim Numcmds As Integer = 4096
         Dim a As Integer
@@ -579,18 +575,13 @@ Friend Class frmMain
         Dim vfield As String
         Dim VFlag As Boolean
         Dim VPos As Integer
-        Dim SOUTstr As String = ""
-        Dim Ncstr As String = ""
-        Dim CMDstring As String = ""
         Dim AssignString As String = ""
         Dim DelayTmp As Double
-        Dim IDNstr As String = ""
         Dim ESRstr As String = ""
         Dim ESRErr As Integer
         Dim nstr As String = ""         'nstr = numrecords
         Dim title As String = ""
         Dim model As String = ""        'model from table read
-        Dim tableCmd As String = ""     'table command from table
 
         'Initialize command table
         Cmdstr = "*ESR?"
