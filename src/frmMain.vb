@@ -92,7 +92,7 @@ Friend Class frmMain
         ckByteCnt.Checked = False
         ckDispAll.Checked = False
         SPACE80S = Space(100)
-        NL = Chr(13) & Chr(10)
+        NL = vbCrLf
         txtError.Text = ""
         txtResults.Text = ""
         combCmd.Text = ""
@@ -915,7 +915,7 @@ Friend Class frmMain
             cmdSave.Enabled = True
             ' term must be set before the *IDN? below, since every send appends it; until Set runs
             ' it is empty.
-            term = Chr(10)                   '<LF> terminator added to end of message sent
+            term = vbLf                      '<LF> terminator added to end of message sent
             termsymbol = "<lf>"
             'Query the UUT for ID and tests
             Cmdstr = "*IDN?"
