@@ -170,8 +170,8 @@ Friend Class frmMain
         Dim ichar As Integer
         Dim temp As String
         Dim i As Integer
-        Dim ln As Integer
-        Dim pos As Integer
+        Dim errpos As Integer
+        Dim errnum As Integer
         temp = ""
         txtError.Visible = False
         Try
@@ -202,20 +202,20 @@ Friend Class frmMain
             'This stucture examines the response batch to get rid of the ESR Error from the last command string.
             'This enables the ESR error value to show up in the TXTResults box, identifying which individual command
             'string causes an error
-            ln = InStr(temp, "ERR")
-            If ln <> 0 Then
+            errpos = InStr(temp, "ERR")
+            If errpos <> 0 Then
                 ' Val reads from the second character after "ERR", skips spaces and stops at the
                 ' first non-digit. Example: "ERR 113<cr><lf>>" gives 113.
-                pos = Val(Mid$(temp, ln + 4, ln + 7))
-                If pos <> 0 Then
-                    txtError.Text = "Prompt returned Error " & Str(pos)
+                errnum = Val(Mid$(temp, errpos + 4, errpos + 7))
+                If errnum <> 0 Then
+                    txtError.Text = "Prompt returned Error " & Str(errnum)
                     txtError.Visible = True
                     Console.Beep()
-                    txtResults.Text = txtResults.Text & NL & "ESR Error on Send " & Str(pos)
+                    txtResults.Text = txtResults.Text & NL & "ESR Error on Send " & Str(errnum)
                     txtResults.Refresh()
                     ' The text from "ERR" on is cut and a CR, LF and prompt are put back, so the
                     ' display below still shows a normal reply line.
-                    temp = Microsoft.VisualBasic.Left(temp, ln - 1) & vbCr & vbLf & ">"
+                    temp = Microsoft.VisualBasic.Left(temp, errpos - 1) & vbCr & vbLf & ">"
                 End If
             End If
             '=========================================================
@@ -279,10 +279,10 @@ Friend Class frmMain
     ''' prompt. A timeout on the linefeed shows what arrived and leaves without further display.
     ''' </summary>
     Private Sub cmdRead_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRead.Click
-        Dim pos As Integer
-        Dim ln As Short
+        Dim errnum As Integer
+        Dim errpos As Short
         Dim i As Integer
-        Dim pos1 As Short
+        Dim ichar As Short
         Dim tempresults As String
         Dim len1 As Short
         Dim crpos As Short
@@ -324,18 +324,18 @@ Friend Class frmMain
             'This stucture examines the response batch to get rid of the ESR Error from the last command string.
             'This enables the ESR error value to show up in the TXTResults box, identifying which individual command
             'string causes an error
-            ln = InStr(tempresults, "ERR")
-            If ln <> 0 Then
-                pos = Val(Mid$(tempresults, ln + 4, ln + 7))
-                If pos <> 0 Then
-                    txtError.Text = "Prompt returned Error " & Str(pos)
+            errpos = InStr(tempresults, "ERR")
+            If errpos <> 0 Then
+                errnum = Val(Mid$(tempresults, errpos + 4, errpos + 7))
+                If errnum <> 0 Then
+                    txtError.Text = "Prompt returned Error " & Str(errnum)
                     txtError.Visible = True
                     Console.Beep()
-                    txtResults.Text = txtResults.Text & NL & "ESR Error on Read " & Str(pos)
+                    txtResults.Text = txtResults.Text & NL & "ESR Error on Read " & Str(errnum)
                     txtResults.Refresh()
                     ' Unlike cmdSend, everything from "ERR" on, including the prompt, is dropped
                     ' here.
-                    tempresults = Microsoft.VisualBasic.Left(tempresults, ln - 1)
+                    tempresults = Microsoft.VisualBasic.Left(tempresults, errpos - 1)
                 End If
             End If
             '=========================================================
@@ -346,8 +346,8 @@ Friend Class frmMain
             Exit Sub
         End Try
         ' The count shown is taken after the ERR text is cut and before terminators are trimmed.
-        pos1 = Len(tempresults)
-        If pos1 = 0 Then
+        ichar = Len(tempresults)
+        If ichar = 0 Then
             txtResults.Text = "Nothing in buffer"
             Exit Sub
         Else
@@ -387,7 +387,7 @@ Friend Class frmMain
                 End If
             End If
             If ckByteCnt.Checked = True Then
-                txtResults.Text = txtResults.Text & NL & "Count = " & Str(pos1)
+                txtResults.Text = txtResults.Text & NL & "Count = " & Str(ichar)
             End If
         End If
     End Sub
