@@ -537,8 +537,8 @@ Friend Class frmMain
             argPathKey = System.IO.Path.GetExtension(argPath)
         End If
         If Not ImageList2.Images.ContainsKey(argPathKey) Then
-            ImageList2.Images.Add(argPathKey, GetShellopenIconAsImage(argPath))
             ImageList2.Images.Add(argPathKey & "-open", GetShellopenIconAsImage(argPath))
+            ImageList2.Images.Add(argPathKey, ImageList2.Images(argPathKey & "-open"))
         End If
 
         Return argPathKey
